@@ -73,6 +73,15 @@ namespace TelreTia.net.Library
 		}
 
 		/// <summary>
+		/// Docks the status bar again once shown, as Mono takes the menu's height from the client area only then.
+		/// </summary>
+		protected override void OnShown(EventArgs e)
+		{
+			base.OnShown(e);
+			PerformLayout();
+		}
+
+		/// <summary>
 		/// Runs every [SetUp] method, the test, then every [TearDown] method, also when the test
 		/// fails; shows the result in the status bar and returns whether the test passed.
 		/// </summary>
