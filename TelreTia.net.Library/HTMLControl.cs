@@ -43,7 +43,8 @@ namespace TelreTia.net.Library
 		public void Click(bool wait)
 		{
 			Act();
-			if (element.TagName == "input" && element.GetDomProperty("type") == "file")
+			string tag = element.TagName;
+			if (tag == "input" && element.GetDomProperty("type") == "file")
 			{
 				page.OpenFile(this);
 				return;
@@ -52,7 +53,7 @@ namespace TelreTia.net.Library
 			{
 				page.Run(frame, "document.loadMark=1;");
 			}
-			if (element.TagName == "area")
+			if (tag == "area")
 			{
 				page.Run(frame, "arguments[0].click();", element);
 			}
