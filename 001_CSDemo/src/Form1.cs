@@ -901,13 +901,13 @@ namespace CS_Demo
 				    test.ASSERT(Page.Control("Language","main"),"日本語");
 
 				    Page.Control("Español","main").Click(true);
-				    test.ASSERT(Page.Control("Español","main"),"Español");
+				    test.ASSERT(Page.Control("Language","main"),"Español");
 
 				    Page.Control("Français","main").Click(true);
-				    test.ASSERT(Page.Control("Français","main"),"Français");
+				    test.ASSERT(Page.Control("Language","main"),"Français");
 
 				    Page.Control("עברית","main").Click(true);
-				    test.ASSERT(Page.Control("עברית","main"),"עברית");
+				    test.ASSERT(Page.Control("Language","main"),"עברית");
 
 				    // Setting Value picks the list entry and is expected to update the Language
 				    // field without a page load.

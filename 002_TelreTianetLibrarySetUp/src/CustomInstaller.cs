@@ -92,6 +92,7 @@ namespace TelreTia.net.Library.SetUp
 					//Code retour du Process
 					intExitCode = objProcess.ExitCode;
 				}
+				objProcess.Dispose();
 				return true;
 			}
 			catch

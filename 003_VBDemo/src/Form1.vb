@@ -672,13 +672,13 @@ Partial Public Class Form1
                 TEST.ASSERT(Page.Control("Language", "main"), "日本語")
 
                 Page.Control("Español", "main").Click(True)
-                TEST.ASSERT(Page.Control("Español", "main"), "Español")
+                TEST.ASSERT(Page.Control("Language", "main"), "Español")
 
                 Page.Control("Français", "main").Click(True)
-                TEST.ASSERT(Page.Control("Français", "main"), "Français")
+                TEST.ASSERT(Page.Control("Language", "main"), "Français")
 
                 Page.Control("עברית", "main").Click(True)
-                TEST.ASSERT(Page.Control("עברית", "main"), "עברית")
+                TEST.ASSERT(Page.Control("Language", "main"), "עברית")
 
                 Page.Control("ListBoxLanguage", "main").Value = "Español"
                 TEST.ASSERT(Page.Control("Language", "main"), "Español")
