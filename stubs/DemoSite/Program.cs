@@ -8,7 +8,7 @@ using Microsoft.Extensions.FileProviders;
 public static class Program
 {
 	/// <summary>Saved customers, oldest first; lock it to use it.</summary>
-	static readonly List<(int Id, string LastName, Dictionary<string, string> Fields)> Customers = new();
+	static readonly List<(int Id, string LastName)> Customers = new();
 
 	/// <summary>Folder that uploaded files are saved into.</summary>
 	static string UploadFolder = "";
@@ -71,7 +71,7 @@ public static class Program
 				lock (Customers)
 				{
 					id = Customers.Count + 1;
-					Customers.Add((id, f["_LastName"].ToString(), f.ToDictionary(p => p.Key, p => p.Value.ToString())));
+					Customers.Add((id, f["_LastName"].ToString()));
 				}
 				return Results.Redirect("MsgBox.asp?CustomerID=" + id);
 			}
