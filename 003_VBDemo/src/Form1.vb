@@ -49,7 +49,7 @@ Partial Public Class Form1
             ' lookup below searches by this name, so a fixed value could match an older customer.
             Dim LastName As String = "Doe" & Environment.TickCount.ToString
             Dim CustomerID As String
-            Dim CustomerProductList As HTMLForm
+            Dim LookupCustomerDialog As HTMLForm
 
             Page.URL = DemoURL
             Page.WaitForPage("default.asp")
@@ -119,11 +119,11 @@ Partial Public Class Form1
             Page.Control("aEditCustomer", "demo1_menu").Click()
 
             ' The lookup dialog opens as a separate popup window. Its controls are reached through
-            ' CustomerProductList without a frame name, not through Page.
-            CustomerProductList = Page.WaitForPopUpWindow("demo1_lookupcustomerdialog.asp", "NewPage1")
+            ' LookupCustomerDialog without a frame name, not through Page.
+            LookupCustomerDialog = Page.WaitForPopUpWindow("demo1_lookupcustomerdialog.asp", "NewPage1")
 
-            CustomerProductList.Control("_ClientID").Text = LastName
-            CustomerProductList.Control("OKButton").Click()
+            LookupCustomerDialog.Control("_ClientID").Text = LastName
+            LookupCustomerDialog.Control("OKButton").Click()
             ' Verify the information of confirmation page
             Page.WaitForPage("demo1_CustomerFound.asp")
 
