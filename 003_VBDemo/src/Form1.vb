@@ -222,12 +222,12 @@ Partial Public Class Form1
             Dim DataFile As DataSet = Page.ToolBox.LoadCSVFile(CSVFile.FileName)
 
             Dim FirstName, LastName As String
-            Dim WithCount As Integer
+            Dim RowIndex As Integer
 
-            For WithCount = 0 To DataFile.Tables(0).Rows.Count - 1
+            For RowIndex = 0 To DataFile.Tables(0).Rows.Count - 1
                 ' These column names must match those given to AddColumns above.
-                LastName = DataFile.Tables(0).Rows(WithCount).Item("LastName").ToString()
-                FirstName = DataFile.Tables(0).Rows(WithCount).Item("FirstName").ToString()
+                LastName = DataFile.Tables(0).Rows(RowIndex).Item("LastName").ToString()
+                FirstName = DataFile.Tables(0).Rows(RowIndex).Item("FirstName").ToString()
 
                 ' The three rows give three Person blocks, each followed by the saved-file note.
                 Page.HtmlDocument2.writeln("<b>Person</b><br>")
@@ -237,7 +237,7 @@ Partial Public Class Form1
                 ' Or Save the HTML Page
                 Page.HtmlDocument2.writeln(String.Format("<br>This HTML text has been save in the file {0}<br>", TmpFileNameDemo))
 
-            Next WithCount
+            Next RowIndex
 
             ' Only the body HTML written by the loop is saved.
             Page.ToolBox.LogFile(TmpFileNameDemo, Page.HtmlDocument2.body.innerHTML)
