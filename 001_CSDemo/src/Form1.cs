@@ -637,8 +637,7 @@ namespace CS_Demo
 					// 3, 6, 10, and the page output is expected to match it after each
 					// HelloJavaScript(i) call.
 					num = num + i;
-					string sTmp = string.Format("HelloJavaScript({0})",i);
-					Page.ExecScript("main",sTmp);
+					Page.ExecScript("main",string.Format("HelloJavaScript({0})",i));
 					test.ASSERT(Page.Control("TextBoxOutPut","main"),num.ToString());
 					Page.Wait(0.5);
 				}
