@@ -124,7 +124,7 @@ namespace TelreTia.net.Library
 			{
 				foreach (string document in (IEnumerable)Run(null, DocumentsScript))
 				{
-					if (document.StartsWith("complete ") && Matches(document.Substring(9), text))
+					if (Loaded(document, text))
 					{
 						return true;
 					}
@@ -134,10 +134,15 @@ namespace TelreTia.net.Library
 		}
 
 		/// <summary>
-		/// Whether url is one that WaitForPage(text) waits for.
+		/// Whether document, a readyState and a URL, has loaded with a URL that WaitForPage(text) waits for.
 		/// </summary>
-		internal static bool Matches(string url, string text)
+		static bool Loaded(string document, string text)
 		{
+			if (!document.StartsWith("complete "))
+			{
+				return false;
+			}
+			string url = document.Substring("complete ".Length);
 			if (text.StartsWith("re:"))
 			{
 				return Regex.IsMatch(url, text.Substring(3));
@@ -250,7 +255,7 @@ namespace TelreTia.net.Library
 					Engine.Driver.SwitchTo().Window(handle);
 					string state = (string)((IJavaScriptExecutor)Engine.Driver).ExecuteScript(
 						"return window.name==arguments[0]?document.readyState+' '+location.href:'';", windowName);
-					if (state.StartsWith("complete ") && Matches(state.Substring(9), url))
+					if (Loaded(state, url))
 					{
 						found = handle;
 						return true;
